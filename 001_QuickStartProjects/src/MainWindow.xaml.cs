@@ -5,9 +5,6 @@ using System.Windows.Media;
 using System.Windows.Media.Animation;
 using QuickStartProjects.CSharp;
 using System.Windows.Controls.Primitives;
-using VIBlend.Utilities;
-using VIBlend.WPF.Themes;
-using VIBlend.Utilities.Options;
 
 namespace QuickStartProjects
 {

@@ -43,9 +43,9 @@ Partial Public Class OverviewDemoVB
         End If
         Dim test As Long
         If Long.TryParse(NumberBox.Text, test) Then
-            ' Only values below 11 are applied. For example, "3" sets three places on all four
-            ' editors, while "12" clears the box.
-            If test < 11 Then
+            ' Only values 0 to 10 are applied. For example, "3" sets three places on all four
+            ' editors, while "12" or "-1" clears the box.
+            If test >= 0 AndAlso test < 11 Then
                 NumberEditor.DecimalPlaces = Fix(test)
                 CurrencyEditor.DecimalPlaces = Fix(test)
                 PercentageEditor.DecimalPlaces = Fix(test)

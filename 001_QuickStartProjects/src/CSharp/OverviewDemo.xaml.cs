@@ -2,10 +2,7 @@ using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Media.Animation;
 using System.Windows.Controls.Primitives;
-using VIBlend.Utilities;
 using VIBlend.WPF.Controls;
-using VIBlend.WPF.Themes;
-using VIBlend.Utilities.Options;
 
 namespace QuickStartProjects.CSharp
 {
