@@ -23,8 +23,9 @@ Partial Public Class ErrorProviderDemoVB
 
 	Public Sub New()
 		Me.InitializeComponent()
-		' The XAML labels use white text, so the window needs a dark background.
-		Me.Background = New SolidColorBrush(Colors.Black)
+		' The XAML labels use white text, so the page needs a dark background; only RootVisual is
+		' shown in MainWindow.
+		Me.RootVisual.Background = New SolidColorBrush(Colors.Black)
 		' The limits come from the XAML texts -10000 and 10000; Long.Parse throws if either is
 		' changed to text that is not a whole number.
 		NumberEditor.Minimum = Long.Parse(Minimum.Text)

@@ -24,8 +24,9 @@ namespace QuickStartProjects.CSharp
             // Required to initialize variables
             InitializeComponent();
 
-            // Make sure the text is white, as theme selector has been remvoed
-            Background = new SolidColorBrush(Colors.Black);
+            // Make sure the white text shows, as theme selector has been remvoed. The page, not
+            // the window, gets the dark background, since only RootVisual is shown in MainWindow.
+            RootVisual.Background = new SolidColorBrush(Colors.Black);
 
             // Set up the minimum and maximum for the Editor
             NumberEditor.Minimum = (decimal)Int64.Parse(this.Minimum.Text);
