@@ -38,7 +38,7 @@ Partial Public Class UndoRedoDemoVB
         ' The list is cleared at the start of each change, so it only shows the latest change and
         ' its result.
         Me.Events.Items.Clear()
-        Me.Events.Items.Add("ValueChanging: " & vbLf & "New:" & args.Value & vbLf & "Old:" & Me.NumberEditor.LastValue)
+        Me.Events.Items.Add("ValueChanging: " & Me.NumberEditor.LastValue)
     End Sub
 
     Private Sub Button_Click(ByVal sender As Object, ByVal e As RoutedEventArgs)
