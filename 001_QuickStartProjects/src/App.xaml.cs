@@ -10,7 +10,8 @@ namespace QuickStartProjects {
         #endregion
         #region Constructors
         public App() {
-        
+            // The demo windows are never shown, so closing the main window must end the application.
+            this.ShutdownMode = ShutdownMode.OnMainWindowClose;
         }
         #endregion
         #region Methods

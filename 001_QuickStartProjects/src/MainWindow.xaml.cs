@@ -12,7 +12,9 @@ namespace QuickStartProjects
     {
         /// <summary>
         /// Each demo is a window whose RootVisual is moved into ContentArea when its menu button is
-        /// checked. ClearContent replaces all of these instances after a demo is removed.
+        /// checked. ClearContent replaces all of these instances after a demo is removed. They are
+        /// created before this window, so the constructor makes this window the application's
+        /// main window, whose closing ends the application.
         /// </summary>
         Overview overViewDemo = new Overview();
         DataBinding dataBindingDemo = new DataBinding();
@@ -25,6 +27,7 @@ namespace QuickStartProjects
         public MainWindow()
         {
             InitializeComponent();
+            Application.Current.MainWindow = this;
             // Every child of NavigationRoot is cast to ToggleButton, so adding any other element
             // type to the menu throws here.
             foreach (ToggleButton currentElement in NavigationRoot.Children)
@@ -231,6 +234,9 @@ namespace QuickStartProjects
             // This relies on the demo page being the last child. The callers only get here when
             // isValidDemo is true, so the collection holds at least the page.
             ContentArea.Children.RemoveAt(ContentArea.Children.Count - 1);
+            // The old instances are closed, so they no longer stay registered with the application.
+            foreach (Window demo in new Window[] { overViewDemo, dataBindingDemo, errorProviderDemo, validationDemo, dateTimeDemo, maskInputDemo, undoRedoDemo })
+                demo.Close();
             this.overViewDemo = new Overview();
             this.dataBindingDemo = new DataBinding();
             this.errorProviderDemo = new ErrorProviderDemo();

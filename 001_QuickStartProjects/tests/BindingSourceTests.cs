@@ -68,6 +68,7 @@ namespace QuickStartProjects.Tests
 
             Assert.Equal("Value is less than the Minimum value!", Assert.Throws<ArgumentException>(() => Set(validation, property, "99")).Message);
             Assert.Equal("Value is greater than the Maximum value!", Assert.Throws<ArgumentException>(() => Set(validation, property, "1,000.01")).Message);
+            Assert.Equal("Value is less than the Minimum value!", Assert.Throws<ArgumentException>(() => Set(validation, property, "-500")).Message);
             Set(validation, property, "not a number");
 
             Assert.Equal("500", Get(validation, property));
@@ -80,7 +81,24 @@ namespace QuickStartProjects.Tests
             Assert.Equal("1234.50", ValueValidation.GetValueString("$1,234.50", ".", true));
             Assert.Equal("1234.50", ValueValidation.GetValueString("1.234,50 €", ",", true));
             Assert.Equal("123450", ValueValidation.GetValueString("$1,234.50", ".", false));
-            Assert.Equal("5.00", ValueValidation.GetValueString("-$5.00", ".", true));
+            Assert.Equal("-5.00", ValueValidation.GetValueString("-$5.00", ".", true));
+        }
+
+        /// <summary>
+        /// The Number editor's Text is plain invariant text; the Currency editor's text is
+        /// formatted in the current culture.
+        /// </summary>
+        [Fact]
+        public void ValidationReadsTheEditorsTextInACommaCulture()
+        {
+            CultureInfo.CurrentCulture = new CultureInfo("de-DE");
+            ValueValidation validation = new ValueValidation(0, 100);
+
+            Set(validation, "TextValue", "12.5");
+            Set(validation, "TextValueCurrency", "12,50 €");
+
+            Assert.Equal("12.5", validation.TextValue);
+            Assert.Equal("12,50 €", validation.TextValueCurrency);
         }
 
         [Fact]

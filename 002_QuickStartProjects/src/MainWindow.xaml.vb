@@ -43,6 +43,10 @@ Partial Public Class MainWindow
         ' Both demos clear their providers before the instances are replaced below.
         If Not Me.errorProviderDemo Is Nothing Then Me.errorProviderDemo.ClearProvider()
         If Not Me.dateTimeDemo Is Nothing Then Me.dateTimeDemo.ClearProvider()
+        ' The old instances are closed, so they no longer stay registered with the application.
+        For Each demo As Window In New Window() {Me.overViewDemo, Me.dataBindingDemo, Me.errorProviderDemo, Me.validationDemo, Me.dateTimeDemo, Me.maskInputDemo, Me.undoRedoDemo}
+            demo.Close()
+        Next
         ' Every demo is rebuilt so the next selection starts from a new instance rather than the
         ' one just edited.
         Me.overViewDemo = New OverviewDemoVB

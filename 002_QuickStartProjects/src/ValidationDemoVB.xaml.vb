@@ -91,8 +91,9 @@ Public Class ValueValidation
         End Get
         Set(ByVal value As String)
             Dim decValue As Decimal
-            ' Text that does not parse is ignored: nothing is stored and no change is raised.
-            If Decimal.TryParse(value, decValue) Then
+            ' The binding hands the editor's Value over in the editor's language, not the current
+            ' culture. Text that does not parse is ignored: nothing is stored and no change is raised.
+            If Decimal.TryParse(value, NumberStyles.Number, CultureInfo.InvariantCulture, decValue) Then
                 If decValue < Me.minimum Then
                     Throw New ArgumentException("Value is less than the Minimum value!")
                 ElseIf decValue > Me.maximum Then
@@ -113,7 +114,7 @@ Public Class ValueValidation
         End Get
         Set(ByVal value As String)
             Dim decValue As Decimal
-            If Decimal.TryParse(value, decValue) Then
+            If Decimal.TryParse(value, NumberStyles.Number, CultureInfo.InvariantCulture, decValue) Then
                 If decValue < Me.minimum Then
                     Throw New ArgumentException("Value is less than the Minimum value!")
                 ElseIf decValue > Me.maximum Then
@@ -132,9 +133,9 @@ Public Class ValueValidation
         Next
     End Sub
     ''' <summary>
-    ''' This keeps only digits and the given separator, which is written as ".". For example,
-    ''' "$1,234.50" with separator "." gives "1234.50". Any other character, including a sign, is
-    ''' dropped.
+    ''' This keeps only a minus sign, digits and the given separator, which is written as ".". For
+    ''' example, "$1,234.50" with separator "." gives "1234.50", and "-$5.00" gives "-5.00". Any other
+    ''' character is dropped.
     ''' </summary>
     Public Shared Function GetValueString(ByVal text As String, ByVal separator As String, ByVal hasSeparator As Boolean) As String
         Dim str As String = ""
@@ -146,7 +147,7 @@ Public Class ValueValidation
     End Function
 
     Private Shared Sub BuildCorrectCharacter(ByVal str As String, ByVal separator As String, ByVal builder As System.Text.StringBuilder, ByVal i As Integer, ByVal hasSeparator As Boolean)
-        If Char.IsDigit(str(i)) Then
+        If Char.IsDigit(str(i)) OrElse str(i) = "-"c Then
             builder.Append(str(i))
         ElseIf str(i).ToString().Equals(separator) Then
             If hasSeparator Then
@@ -162,10 +163,10 @@ Public Class ValueValidation
             Return textValueCurrencyField
         End Get
         Set(ByVal value As String)
-            Dim readyString As String = ValueValidation.GetValueString(value, CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator, True)
+            Dim readyString As String = ValueValidation.GetValueString(value, CultureInfo.InvariantCulture.NumberFormat.CurrencyDecimalSeparator, True)
 
             Dim decValue As Decimal
-            If Decimal.TryParse(readyString, decValue) Then
+            If Decimal.TryParse(readyString, NumberStyles.Number, CultureInfo.InvariantCulture, decValue) Then
                 If decValue < Me.minimum Then
                     Throw New ArgumentException("Value is less than the Minimum value!")
                 ElseIf decValue > Me.maximum Then

@@ -58,6 +58,7 @@ Public Class BindingSourceTests
 
         Assert.Equal("Value is less than the Minimum value!", Assert.Throws(Of ArgumentException)(Sub() SetText(validation, name, "99")).Message)
         Assert.Equal("Value is greater than the Maximum value!", Assert.Throws(Of ArgumentException)(Sub() SetText(validation, name, "1,000.01")).Message)
+        Assert.Equal("Value is less than the Minimum value!", Assert.Throws(Of ArgumentException)(Sub() SetText(validation, name, "-500")).Message)
         SetText(validation, name, "not a number")
 
         Assert.Equal("500", GetText(validation, name))
@@ -69,7 +70,24 @@ Public Class BindingSourceTests
         Assert.Equal("1234.50", ValueValidation.GetValueString("$1,234.50", ".", True))
         Assert.Equal("1234.50", ValueValidation.GetValueString("1.234,50 €", ",", True))
         Assert.Equal("123450", ValueValidation.GetValueString("$1,234.50", ".", False))
-        Assert.Equal("5.00", ValueValidation.GetValueString("-$5.00", ".", True))
+        Assert.Equal("-5.00", ValueValidation.GetValueString("-$5.00", ".", True))
+    End Sub
+
+    ''' <summary>
+    ''' The editors' decimal Value reaches these strings through the binding, which converts it in
+    ''' the editors' language (en-US by default), whatever the current culture.
+    ''' </summary>
+    <Theory>
+    <InlineData("TextValue")>
+    <InlineData("TextValueFixedPoint")>
+    <InlineData("TextValueCurrency")>
+    Public Sub ValidationReadsTheBoundValueInACommaCulture(ByVal name As String)
+        CultureInfo.CurrentCulture = New CultureInfo("de-DE")
+        Dim validation As New ValueValidation(0, 100)
+
+        SetText(validation, name, "12.5")
+
+        Assert.Equal("12.5", GetText(validation, name))
     End Sub
 
     <Fact>

@@ -154,9 +154,10 @@ namespace QuickStartProjects.CSharp
             set
             {
                 decimal temp;
-                // Text that does not parse is silently ignored. The stored value and the editor's
-                // binding stay unchanged and no error is shown.
-                if (decimal.TryParse(value, out temp))
+                // The Number editor's Text is plain invariant text. Text that does not parse is
+                // silently ignored. The stored value and the editor's binding stay unchanged and no
+                // error is shown.
+                if (decimal.TryParse(value, System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.InvariantCulture, out temp))
                 {
                     if (temp < minimum)
                     {
@@ -211,10 +212,10 @@ namespace QuickStartProjects.CSharp
             }
         }
         /// <summary>
-        /// Reduces formatted text to digits plus at most a '.' separator, so a currency string can
-        /// be parsed. For example "$1,234.50" with separator "." becomes "1234.50". A minus sign
-        /// and grouping characters are dropped, so "-$5.00" yields "5.00" and passes a negative
-        /// Minimum check as positive. A null text throws NullReferenceException.
+        /// Reduces formatted text to a minus sign, digits and at most a '.' separator, so a currency
+        /// string can be parsed. For example "$1,234.50" with separator "." becomes "1234.50", and
+        /// "-$5.00" yields "-5.00". Grouping characters are dropped. A null text throws
+        /// NullReferenceException.
         /// </summary>
         public static String GetValueString(String text, String separator, bool hasSeparator)
         {
@@ -226,12 +227,12 @@ namespace QuickStartProjects.CSharp
             return result;
         }
         /// <summary>
-        /// Characters other than digits and the separator are discarded. The separator is compared
-        /// as a whole string, so a separator longer than one character never matches.
+        /// Characters other than digits, a minus sign and the separator are discarded. The separator
+        /// is compared as a whole string, so a separator longer than one character never matches.
         /// </summary>
         private static void BuildCorrectCharacter(String str, String separator, System.Text.StringBuilder builder, int i, bool hasSeparator)
         {
-            if (char.IsDigit(str[i]))
+            if (char.IsDigit(str[i]) || str[i] == '-')
             {
                 builder.Append(str[i]);
             }
@@ -239,9 +240,8 @@ namespace QuickStartProjects.CSharp
             {
                 if (hasSeparator)
                 {
-                    // The culture's separator is rewritten to '.', which decimal.TryParse then
-                    // reads under the current culture. With a ',' decimal culture, "12,50" becomes
-                    // "12.50", and '.' is that culture's group separator.
+                    // The culture's separator is rewritten to '.', which TextValueCurrency reads
+                    // in the invariant culture.
                     builder.Append(".");
                 }
             }
@@ -259,7 +259,7 @@ namespace QuickStartProjects.CSharp
                 // Currency text carries a symbol and grouping characters, so it is cleaned up
                 // before parsing. The other two properties parse their raw text.
                 String str = GetValueString(value, System.Globalization.CultureInfo.CurrentCulture.NumberFormat.CurrencyDecimalSeparator, true);
-                if (decimal.TryParse(str, out temp))
+                if (decimal.TryParse(str, System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.InvariantCulture, out temp))
                 {
                     if (temp < minimum)
                     {

@@ -64,8 +64,8 @@ Namespace My
             Private Shared Function Create__Instance__(Of T As {New, Global.System.Windows.Window})(ByVal Instance As T) As T
                 If Instance Is Nothing Then
                     If s_WindowBeingCreated IsNot Nothing Then
-                        ' A type already recorded on this thread makes the request throw instead
-                        ' of constructing a second instance.
+                        ' A type still under construction on this thread makes the request throw
+                        ' instead of constructing a second instance.
                         If s_WindowBeingCreated.ContainsKey(GetType(T)) Then
                             Throw New Global.System.InvalidOperationException("The window cannot be accessed via My.Windows from the Window constructor.")
                         End If
@@ -73,7 +73,11 @@ Namespace My
                         s_WindowBeingCreated = New Global.System.Collections.Hashtable()
                     End If
                     s_WindowBeingCreated.Add(GetType(T), Nothing)
-                    Return New T()
+                    Try
+                        Return New T()
+                    Finally
+                        s_WindowBeingCreated.Remove(GetType(T))
+                    End Try
                 End If
                 Return Instance
             End Function
