@@ -40,6 +40,9 @@ Partial Public Class DateTimeEditorDemoVB
 		AddHandler Alignment.SelectionChanged, AddressOf Alignment_SelectionChanged
 		AddHandler Minimum.TextChanged, AddressOf Minimum_TextChanged
 		AddHandler Maximum.TextChanged, AddressOf Maximum_TextChanged
+		' Text left unparseable when the user leaves a box is reset then.
+		AddHandler Minimum.LostFocus, Sub() Minimum_TextChanged(Minimum, Nothing)
+		AddHandler Maximum.LostFocus, Sub() Maximum_TextChanged(Maximum, Nothing)
 
 		' LayoutRoot exists only after InitializeComponent, so the provider is added here rather
 		' than where the field is declared.
@@ -125,11 +128,11 @@ Partial Public Class DateTimeEditorDemoVB
 	Private Sub Maximum_TextChanged(sender As Object, e As TextChangedEventArgs)
 		Dim res As DateTime
 		' TryParse uses the current culture, as ToShortDateString does. Text that does not parse,
-		' including an empty box, is replaced by the default; that assignment raises TextChanged
-		' again, which then parses.
+		' including an empty box, is replaced by the default once the user is no longer typing in
+		' the box; that assignment raises TextChanged again, which then parses.
 		If DateTime.TryParse(Maximum.Text, res) Then
 			ShortDate.Maximum = res
-		Else
+		ElseIf Not Maximum.IsKeyboardFocused Then
 			Dim max As New DateTime(2100, 1, 1)
 			Maximum.Text = max.ToShortDateString()
 		End If
@@ -139,7 +142,7 @@ Partial Public Class DateTimeEditorDemoVB
 		Dim res As DateTime
 		If DateTime.TryParse(Minimum.Text, res) Then
 			ShortDate.Minimum = res
-		Else
+		ElseIf Not Minimum.IsKeyboardFocused Then
 			Dim min As New DateTime(1900, 1, 1)
 			Minimum.Text = min.ToShortDateString()
 		End If

@@ -77,11 +77,12 @@ Partial Public Class ErrorProviderDemoVB
 
 	Private Sub Maximum_TextChanged(sender As Object, e As TextChangedEventArgs)
 		Dim res As Long
-		' Text that is not a whole number in the Long range, including an empty box, is replaced
-		' by the default; that assignment raises TextChanged again, which then parses.
+		' Text that is not a whole number in the Long range is replaced by the default; that
+		' assignment raises TextChanged again, which then parses. An empty box or a lone minus
+		' sign is left for the user to finish typing.
 		If Long.TryParse(Maximum.Text, res) Then
 			NumberEditor.Maximum = res
-		Else
+		ElseIf Maximum.Text <> "" AndAlso Maximum.Text <> "-" Then
 			Maximum.Text = "10000"
 		End If
 	End Sub
@@ -90,7 +91,7 @@ Partial Public Class ErrorProviderDemoVB
 		Dim res As Long
 		If Long.TryParse(Minimum.Text, res) Then
 			NumberEditor.Minimum = res
-		Else
+		ElseIf Minimum.Text <> "" AndAlso Minimum.Text <> "-" Then
 			Minimum.Text = "-10000"
 		End If
 

@@ -39,14 +39,14 @@ Partial Public Class ValidationDemoVB
 
     Private Sub Maximum_TextChanged(ByVal sender As Object, ByVal e As TextChangedEventArgs)
         Dim max As Long
-        ' Text that fails to parse, including an empty box, is replaced. Setting the text raises
-        ' TextChanged again, so a nested call applies 10000 before this call rebuilds the data
-        ' below.
+        ' Text that fails to parse is replaced, but an empty box or a lone minus sign is left for
+        ' the user to finish typing. Setting the text raises TextChanged again, so a nested call
+        ' applies 10000 before this call rebuilds the data below.
         If Long.TryParse(Me.Maximum.Text, max) Then
             Me.NumberEditor.Maximum = max
             Me.CurrencyEditor.Maximum = max
             Me.FixedPointEditor.Maximum = max
-        Else
+        ElseIf Me.Maximum.Text <> "" AndAlso Me.Maximum.Text <> "-" Then
             Me.Maximum.Text = "10000"
         End If
 
@@ -62,7 +62,7 @@ Partial Public Class ValidationDemoVB
             Me.NumberEditor.Minimum = min
             Me.CurrencyEditor.Minimum = min
             Me.FixedPointEditor.Minimum = min
-        Else
+        ElseIf Me.Minimum.Text <> "" AndAlso Me.Minimum.Text <> "-" Then
             Me.Minimum.Text = "-10000"
         End If
 

@@ -43,6 +43,9 @@ namespace QuickStartProjects.CSharp
             // run them and set ShortDate's range through the same parse path.
             Minimum.TextChanged += new TextChangedEventHandler(Minimum_TextChanged);
             Maximum.TextChanged += new TextChangedEventHandler(Maximum_TextChanged);
+            // Text left unparseable when the user leaves a box is reset then.
+            Minimum.LostFocus += delegate { Minimum_TextChanged(Minimum, null); };
+            Maximum.LostFocus += delegate { Maximum_TextChanged(Maximum, null); };
             LayoutRoot.Children.Add(provider);
             ShortDate.ValueChanged += new EventHandler(Editor_ValueChanged);
             LongDate.ValueChanged += new EventHandler(Editor_ValueChanged);
@@ -121,13 +124,13 @@ namespace QuickStartProjects.CSharp
         {
             DateTime MaximumDate;
             // TryParse and ToShortDateString both use the current culture, so the reset text
-            // parses. Unparseable text resets the box, which re-enters this handler and sets
-            // ShortDate.Maximum back to 2100-01-01.
+            // parses. Unparseable text resets the box once the user is no longer typing in it,
+            // which re-enters this handler and sets ShortDate.Maximum back to 2100-01-01.
             if (DateTime.TryParse(Maximum.Text, out MaximumDate))
             {
                 ShortDate.Maximum = MaximumDate;
             }
-            else
+            else if (!Maximum.IsKeyboardFocused)
             {
                 DateTime dt = new DateTime(2100, 1, 1);
                 Maximum.Text = dt.ToShortDateString();
@@ -137,13 +140,13 @@ namespace QuickStartProjects.CSharp
         void Minimum_TextChanged(object sender, TextChangedEventArgs e)
         {
             DateTime MinimumDate;
-            // Unparseable text resets the box to 1900-01-01, which re-enters this handler and
-            // restores ShortDate.Minimum.
+            // Unparseable text resets the box to 1900-01-01 once the user is no longer typing in
+            // it, which re-enters this handler and restores ShortDate.Minimum.
             if (DateTime.TryParse(Minimum.Text, out MinimumDate))
             {
                 ShortDate.Minimum = MinimumDate;
             }
-            else
+            else if (!Minimum.IsKeyboardFocused)
             {
                 DateTime dt = new DateTime(1900, 1, 1);
                 Minimum.Text = dt.ToShortDateString();

@@ -82,11 +82,11 @@ namespace QuickStartProjects.CSharp
                 // Change the Maximum value
                 NumberEditor.Maximum = (decimal)temp;
             }
-            else
+            else if (this.Maximum.Text != "" && this.Maximum.Text != "-")
             {
-                // Setting Text re-enters this handler, which then applies 10000. New bounds take
-                // effect only on the next value change, because nothing re-runs the range check
-                // here.
+                // An empty box or a lone minus sign is left for the user to finish typing. Setting
+                // Text re-enters this handler, which then applies 10000. New bounds take effect
+                // only on the next value change, because nothing re-runs the range check here.
                 this.Maximum.Text = "10000";
             }            
         }
@@ -106,7 +106,7 @@ namespace QuickStartProjects.CSharp
                 // Change the Minimum value
                 NumberEditor.Minimum = (decimal)temp;
             }
-            else
+            else if (this.Minimum.Text != "" && this.Minimum.Text != "-")
             {
                 this.Minimum.Text = "-10000";
             }           

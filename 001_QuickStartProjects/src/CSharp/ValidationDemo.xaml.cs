@@ -61,8 +61,8 @@ namespace QuickStartProjects.CSharp
         {
             // Attempt to parse the value
             long temp;
-            // An empty box, a minus sign alone, or a number outside the Int64 range all fail here
-            // and fall through to the reset below.
+            // An empty box and a minus sign alone are left for the user to finish typing; other
+            // text that fails here, such as a number outside the Int64 range, is reset below.
             bool parsed = long.TryParse(this.Maximum.Text, out temp);
             if (parsed)
             {                
@@ -71,7 +71,7 @@ namespace QuickStartProjects.CSharp
                 CurrencyEditor.Maximum = (decimal)temp;
                 FixedPointEditor.Maximum = (decimal)temp;                
             }
-            else
+            else if (this.Maximum.Text != "" && this.Maximum.Text != "-")
             {
                 // Setting Text raises TextChanged again, re-entering this handler. That nested
                 // call parses "10000", applies it and rebuilds the DataContext before this call
@@ -106,7 +106,7 @@ namespace QuickStartProjects.CSharp
                 CurrencyEditor.Minimum = (decimal)temp;
                 FixedPointEditor.Minimum = (decimal)temp;                
             }
-            else
+            else if (this.Minimum.Text != "" && this.Minimum.Text != "-")
             {
                 // Setting Text re-enters this handler, which then parses "-10000" and applies it.
                 this.Minimum.Text = "-10000";
